@@ -517,6 +517,8 @@ Public Class frmMair
         End If
         My.Settings._Twbi = frmCcnd.txtTwbi.Text
         My.Settings._Tdpi = frmCcnd.txtTdpi.Text
+        '終了(End)では終了時の保存が行われないため、ここで保存する
+        My.Settings.Save()
     End Sub
 
     Private Sub バージョンAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles バージョンAToolStripMenuItem.Click

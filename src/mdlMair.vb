@@ -516,8 +516,8 @@ Module mdlMair
                     End If
                 End If
                 ' Humidity is recomputed from the solved DB and the given WB. This call takes mXa
-                ' and nWB as parameters instead of branching here.
-                X = fnMAir.FXa_DBWB(DBK, WBK, mXa, nWB) 'ここで改めて湿球WBで計算してみるべき
+                ' and the wet-bulb state mWB set above as parameters instead of branching here.
+                X = fnMAir.FXa_DBWB(DBK, WBK, mXa, mWB) 'ここで改めて湿球WBで計算してみるべき
                 RH = fnMAir.FRH_TX(DBK, X)
                 DPK = fnMAir.FDP_Xa(X)
                 If DPK <= Tdpi Then
