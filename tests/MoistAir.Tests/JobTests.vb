@@ -38,14 +38,7 @@ Public Class JobTests
     Public Sub HumidityTableFillsOneRowAStepAndAppends()
         Ui.Run(Sub()
                    Dim main = Ui.Start()
-                   main.湿度表ToolStripMenuItem.PerformClick()
-                   Dim tbl = Forms.frmTbl
-                   tbl.cmbHData.SelectedIndex = 2
-                   tbl.txtHData.Text = "50"
-                   tbl.cmbVData.SelectedIndex = 0
-                   tbl.txtVmin.Text = "0"
-                   tbl.txtVmax.Text = "30"
-                   tbl.txtVinc.Text = "5"
+                   Dim tbl = Ui.FillTable(main, 2, "50", 0, "0", "30", "5")
                    tbl.btnCalTbl.PerformClick()
                    Dim grid = main.DataGridView1
                    Assert.Equal(8, grid.RowCount)
@@ -138,14 +131,7 @@ Public Class JobTests
     Public Sub PrintDrawsSixtyRowsAPageInTheirColours()
         Ui.Run(Sub()
                    Dim main = Ui.Start()
-                   main.湿度表ToolStripMenuItem.PerformClick()
-                   Dim tbl = Forms.frmTbl
-                   tbl.cmbHData.SelectedIndex = 2
-                   tbl.txtHData.Text = "50"
-                   tbl.cmbVData.SelectedIndex = 0
-                   tbl.txtVmin.Text = "-29"
-                   tbl.txtVmax.Text = "30"
-                   tbl.txtVinc.Text = "1"
+                   Dim tbl = Ui.FillTable(main, 2, "50", 0, "-29", "30", "1")
                    tbl.btnCalTbl.PerformClick()
                    ' The print dialog is answered with OK; the pages are kept instead of sent to the printer.
                    Dim preview As New PreviewPrintController

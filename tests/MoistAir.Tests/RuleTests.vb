@@ -79,14 +79,7 @@ Public Class RuleTests
     Public Sub HumidityTableRejectsBadInputWithItsMessage(ByVal fixedIndex As Integer, ByVal fixedValue As String, ByVal steppedIndex As Integer, ByVal min As String, ByVal max As String, ByVal inc As String, ByVal message As String)
         Ui.Run(Sub()
                    Dim main = Ui.Start()
-                   main.湿度表ToolStripMenuItem.PerformClick()
-                   Dim tbl = Forms.frmTbl
-                   tbl.cmbHData.SelectedIndex = fixedIndex
-                   tbl.txtHData.Text = fixedValue
-                   tbl.cmbVData.SelectedIndex = steppedIndex
-                   tbl.txtVmin.Text = min
-                   tbl.txtVmax.Text = max
-                   tbl.txtVinc.Text = inc
+                   Dim tbl = Ui.FillTable(main, fixedIndex, fixedValue, steppedIndex, min, max, inc)
                    Assert.Equal({message}, Ui.Answering(Sub() tbl.btnCalTbl.PerformClick()))
                    Assert.Equal(1, main.DataGridView1.RowCount)
                    Assert.Equal(0, mCal)
@@ -97,14 +90,7 @@ Public Class RuleTests
     Public Sub HumidityTableStepsDownFromALargerMinimumToASmallerMaximum()
         Ui.Run(Sub()
                    Dim main = Ui.Start()
-                   main.湿度表ToolStripMenuItem.PerformClick()
-                   Dim tbl = Forms.frmTbl
-                   tbl.cmbHData.SelectedIndex = 2
-                   tbl.txtHData.Text = "50"
-                   tbl.cmbVData.SelectedIndex = 0
-                   tbl.txtVmin.Text = "30"
-                   tbl.txtVmax.Text = "0"
-                   tbl.txtVinc.Text = "-5"
+                   Dim tbl = Ui.FillTable(main, 2, "50", 0, "30", "0", "-5")
                    tbl.btnCalTbl.PerformClick()
                    Dim grid = main.DataGridView1
                    Assert.Equal({"30", "25", "20", "15", "10", "5", "0"}, Enumerable.Range(0, 7).Select(Function(r) CStr(grid.Rows(r).Cells(0).Value)))

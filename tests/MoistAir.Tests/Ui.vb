@@ -63,6 +63,19 @@ Friend Module Ui
         Return Forms.frmMair
     End Function
 
+    ''' <summary>Opens the humidity table through its menu and fills in its fields.</summary>
+    Friend Function FillTable(ByVal main As frmMair, ByVal fixedIndex As Integer, ByVal fixedValue As String, ByVal steppedIndex As Integer, ByVal min As String, ByVal max As String, ByVal inc As String) As frmTbl
+        main.湿度表ToolStripMenuItem.PerformClick()
+        Dim tbl = Forms.frmTbl
+        tbl.cmbHData.SelectedIndex = fixedIndex
+        tbl.txtHData.Text = fixedValue
+        tbl.cmbVData.SelectedIndex = steppedIndex
+        tbl.txtVmin.Text = min
+        tbl.txtVmax.Text = max
+        tbl.txtVinc.Text = inc
+        Return tbl
+    End Function
+
     ''' <summary>Clicks the new row, then row, as a user does; entering row raises RowEnter.</summary>
     Friend Sub Enter(ByVal grid As DataGridView, ByVal row As Integer)
         grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(0)
