@@ -524,8 +524,8 @@ Public Class clsMAir
     ''' <returns>Specific volume (m^3/kg)</returns>
     ''' <remarks></remarks>
     Public Function FVa_DBXA(ByRef TK As Double, ByRef X As Double) As Double
-        ' Example: 293.15 K and X = 0.01 give 29.27047·293.15·0.00980665/101.325 ≈ 0.830 m³/kg.
-        Return (29.27 + 0.04706 * X) * TK * 0.00980665 / Patm
+        ' Example: 293.15 K and X = 0.01 give (29.27 + 0.4706)·293.15·0.00980665/101.325 ≈ 0.844 m³/kg.
+        Return (29.27 + 47.06 * X) * TK * 0.00980665 / Patm
     End Function
     ''' <summary>
     ''' Calculate dew point temperature (K) above 0.01 °C given the humidity ratio (kg/kg)

@@ -464,11 +464,11 @@ Public Class frmMair
                 For j = 0 To DataGridView1.Columns.Count - 1
                     Select Case j
                         Case 0
-                            sb.Append("""" & DataGridView1.Rows(i).Cells(j).Value.ToString & """")
+                            sb.Append("""" & DataGridView1.Rows(i).Cells(j).Value & """")
                         Case DataGridView1.Columns.Count - 1
-                            sb.Append("," & """" & DataGridView1.Rows(i).Cells(j).Value.ToString & """" & vbCrLf)
+                            sb.Append("," & """" & DataGridView1.Rows(i).Cells(j).Value & """" & vbCrLf)
                         Case Else
-                            sb.Append("," & """" & DataGridView1.Rows(i).Cells(j).Value.ToString & """")
+                            sb.Append("," & """" & DataGridView1.Rows(i).Cells(j).Value & """")
                     End Select
 
                 Next j

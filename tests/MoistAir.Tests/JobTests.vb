@@ -25,12 +25,12 @@ Public Class JobTests
                    Dim grid = main.DataGridView1
                    grid.Rows.Add("25", "20")
                    Ui.Enter(grid, 0)
-                   Assert.Equal({"25", "20", "63.5", "0.0126", "17.6", "57.22", "1.028", "0.845"}, Ui.RowText(grid, 0))
+                   Assert.Equal({"25", "20", "63.5", "0.0126", "17.6", "57.22", "1.028", "0.862"}, Ui.RowText(grid, 0))
                    Assert.Equal(Color.Blue, grid.Rows(0).Cells(2).Style.ForeColor)
                    ' A new relative humidity is paired with the dry bulb; the wet bulb is worked out again.
                    grid.Rows(0).Cells(2).Value = "50"
                    Ui.Enter(grid, 0)
-                   Assert.Equal({"25", "17.9", "50", "0.00988", "13.9", "50.29", "1.023", "0.845"}, Ui.RowText(grid, 0))
+                   Assert.Equal({"25", "17.9", "50", "0.00988", "13.9", "50.29", "1.023", "0.858"}, Ui.RowText(grid, 0))
                End Sub)
     End Sub
 
@@ -116,12 +116,17 @@ Public Class JobTests
                    Dim main = Ui.Start()
                    main.DataGridView1.Rows.Add("25", "20")
                    Ui.Enter(main.DataGridView1, 0)
+                   ' A blank row, as 既存の表に追加 leaves one, is written as empty fields.
+                   main.DataGridView1.Rows.Add()
+                   main.DataGridView1.Rows.Add("25", "20")
+                   Ui.Enter(main.DataGridView1, 2)
                    Dim name = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString & ".csv")
                    main.SaveFileDialog1.InitialDirectory = IO.Path.GetTempPath()
                    main.SaveFileDialog1.FileName = IO.Path.GetFileName(name)
                    Ui.Answering(Sub() main.名前を付けて保存ToolStripMenuItem.PerformClick())
+                   Dim row = """25"",""20"",""63.2"",""0.0125"",""17.5"",""57.08"",""1.028"",""0.862""" & vbCrLf
                    Dim expected = """乾球温度[℃]"",""湿球温度[℃]"",""相対湿度[%]"",""絶対湿度[kg/kg(DA]"",""露点温度[℃]"",""比エンタルピ[kJ/kg(DA)]"",""比熱[kJ/kg(DA)K]"",""比容積[m^3/kg(DA)]""" & vbCrLf &
-                                  """25"",""20"",""63.2"",""0.0125"",""17.5"",""57.08"",""1.028"",""0.845""" & vbCrLf
+                                  row & """"","""","""","""","""","""","""",""""" & vbCrLf & row
                    Assert.Equal(Text.Encoding.GetEncoding(932).GetBytes(expected), IO.File.ReadAllBytes(name))
                    IO.File.Delete(name)
                End Sub)

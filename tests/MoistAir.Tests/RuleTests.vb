@@ -60,7 +60,7 @@ Public Class RuleTests
                    Dim grid = main.DataGridView1
                    grid.Rows.Add("298.15", "293.15")
                    Ui.Enter(grid, 0)
-                   Assert.Equal({"298.15", "293.15", "63.2", "0.0125", "290.7", "57.08", "1.028", "0.845"}, Ui.RowText(grid, 0))
+                   Assert.Equal({"298.15", "293.15", "63.2", "0.0125", "290.7", "57.08", "1.028", "0.862"}, Ui.RowText(grid, 0))
                    Assert.Equal({"乾球温度は233.1499～363.1501Kの範囲で入力してください"},
                                 Ui.Answering(Sub() calMair({"30", "20", "", "", "", "", ""}, New String(10) {}, "", "", "")))
                End Sub)
