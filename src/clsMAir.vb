@@ -1001,10 +1001,10 @@ Public Class clsMAir
                 ' check to see if anything below 0 C
                 If DBK > 273.15 Then
                     ' This is the humidity a wet bulb of 273.15 K would give. With tw = 0 the
-                    ' denominator is 2501 alone.
+                    ' water enthalpy is 0 and the denominator is 2501 + 1.846·t.
                     loc2 = 273.15
                     loc7 = Me.FXs_T(loc2)
-                    loc6 = loc7 - (1.005 + 1.846 * loc7) * (DBK - loc2) / 2501.0
+                    loc6 = loc7 - (1.005 + 1.846 * loc7) * (DBK - loc2) / (2501.0 + 1.846 * (DBK - 273.15))
                 End If
                 ' When DBK ≤ 273.15 K, loc6 was not set on this call and holds 0, but the Or is
                 ' already true. The ice path needs nWB to equal "ice" in both cases.

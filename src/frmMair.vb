@@ -185,7 +185,7 @@ Public Class frmMair
         dgvLineCnt = DataGridView1.RowCount
 
 
-        Dim currentLineNo As Integer = DataGridView1.CurrentRow.Index
+        Dim currentLineNo As Integer = DataGridView1.SelectedRows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Index).DefaultIfEmpty(-1).Max()
 
         '選択されている行を削除
         Dim row As DataGridViewRow
@@ -193,13 +193,14 @@ Public Class frmMair
         For Each row In DataGridView1.SelectedRows
             If Not row.IsNewRow Then
                 DataGridView1.Rows.Remove(row)
+                delCnt += 1 '行数カウンタのインクリメント
             End If
-            delCnt += 1 '行数カウンタのインクリメント
         Next
         'データ抹消(入れ込み)
         If delCnt <> 0 Then
             ' Moves tblData up by the number of deleted rows so it stays lined up with grid rows.
-            ' This assumes the selected rows end at the current row.
+            ' This assumes the selected rows are one block, which ends at the last selected row
+            ' other than the new row.
             For i = currentLineNo - delCnt + 1 To dgvLineCnt - delCnt
                 For j = 0 To 7
 
@@ -280,10 +281,10 @@ Public Class frmMair
 
         If currentPage = 1 Then
             currentPageSt = 60
-            ' Page count is the ceiling of (rowCnt + 1) / 60. For example, 120 rows give 121 \ 60
-            ' = 2 with remainder 1, so 3 pages.
-            totalPage = (rowCnt + 1) \ currentPageSt
-            If (rowCnt + 1) Mod currentPageSt > 0 Then
+            ' Page count is the ceiling of rowCnt / 60. For example, 120 rows give 120 \ 60 = 2
+            ' with remainder 0, so 2 pages.
+            totalPage = rowCnt \ currentPageSt
+            If rowCnt Mod currentPageSt > 0 Then
                 totalPage = totalPage + 1
             End If
 
@@ -405,11 +406,10 @@ Public Class frmMair
 
                     End If
 
-                    ' Resets x from the column index so centring offsets do not carry into the
-                    ' next column.
-                    tx = frontMargine + (col + 1) * maxLength
-
                 End If
+                ' Resets x from the column index, for an empty cell too, so centring offsets do not
+                ' carry into the next column.
+                tx = frontMargine + (col + 1) * maxLength
             Next col
         Next currentRow
 
@@ -421,6 +421,8 @@ Public Class frmMair
             e.HasMorePages = False
         End If
         currentPage += 1
+        reportFont.Dispose()
+        sReportFont.Dispose()
     End Sub
 
     Private Sub 終了ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 終了ToolStripMenuItem.Click
@@ -517,7 +519,7 @@ Public Class frmMair
         End If
         My.Settings._Twbi = frmCcnd.txtTwbi.Text
         My.Settings._Tdpi = frmCcnd.txtTdpi.Text
-        '終了(End)では終了時の保存が行われないため、ここで保存する
+        '計算条件はここでだけ保存する(終了時の自動保存は行わない)
         My.Settings.Save()
     End Sub
 

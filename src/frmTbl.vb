@@ -62,6 +62,12 @@ Public Class frmTbl
             MessageBox.Show(msg, "入力エラー")
             Exit Sub
         End Try
+        ' A step of zero never reaches the maximum.
+        If DX = 0 Then
+            msg = "増分の入力値に誤りがあります"
+            MessageBox.Show(msg, "入力エラー")
+            Exit Sub
+        End If
 
         'VDataのチェック
         Select Case j
@@ -176,6 +182,12 @@ Public Class frmTbl
         ' only 7 values (10 to 28).
         count = CInt(Math.Abs(maxX - minX) / DX + 1)
         l = frmMair.DataGridView1.Rows.Count
+        ' tblData holds rows 0 to 500, and the table is written from row l when appended.
+        If count + If(chkAdd.Checked, l, 0) > 500 Then
+            msg = "行数は最大500までです。"
+            MessageBox.Show(msg, "入力エラー")
+            Exit Sub
+        End If
 
         If chkAdd.Checked = True Then
             k = l
@@ -238,16 +250,17 @@ Public Class frmTbl
             ' row in place.
             k = k + 1
             ' Direction comes from max against min, not from the step sign. Stepping stops before
-            ' passing maxX, so the last row can fall short of it. When max equals min, exactly one
-            ' row is produced.
+            ' passing maxX, so the last row can fall short of it; a millionth of the step allows for
+            ' rounding in the sum, so 0 to 0.3 by 0.1 still reaches 0.3. When max equals min,
+            ' exactly one row is produced.
             If maxX > minX Then
-                If XV + DX > maxX Then
+                If XV + DX > maxX + DX / 1000000 Then
                     Exit Do
                 Else
                     XV = XV + DX
                 End If
             Else
-                If XV - DX < maxX Then
+                If XV - DX < maxX - DX / 1000000 Then
                     Exit Do
                 Else
                     XV = XV - DX

@@ -108,7 +108,7 @@ Module mdlMair
             End Try
 
             If WBK <> -999.0 Then
-                If WBK >= 363.151 Then
+                If WBK >= 363.151 Or WBK < WBKmin Then
                     msg = "湿球温度は" & WBKmin - cTUnit & "～" & WBKmax - cTUnit & sTUnit & "の範囲で入力してください"
                     MessageBox.Show(msg, "入力エラー")
                     Exit Sub

@@ -144,8 +144,8 @@ Public Class JobTests
                    Ui.Answering(Sub() main.印刷ToolStripMenuItem.PerformClick())
                    Dim pages = preview.GetPreviewPageInfo()
                    Assert.Equal(2, pages.Length)
-                   Assert.True(Ui.HasColour(CType(pages(0).Image, Bitmap), Color.Green))
-                   Assert.False(Ui.HasColour(CType(pages(1).Image, Bitmap), Color.Green))
+                   Assert.NotEmpty(Ui.Pixels(CType(pages(0).Image, Bitmap), Color.Green))
+                   Assert.Empty(Ui.Pixels(CType(pages(1).Image, Bitmap), Color.Green))
                End Sub)
     End Sub
 
@@ -184,6 +184,13 @@ Public Class JobTests
                    Assert.Equal(3, grid.RowCount)
                    Assert.Equal("20", grid.Rows(1).Cells(0).Value)
                    Assert.Equal(Ui.RowText(grid, 1), Enumerable.Range(0, 8).Select(Function(c) tblData(1, c)))
+                   ' Every row, the new row too, selected by its header while the current cell stays in row 0.
+                   grid.CurrentCell = grid.Rows(0).Cells(0)
+                   For Each r As DataGridViewRow In grid.Rows
+                       r.Selected = True
+                   Next
+                   main.切り取りToolStripMenuItem.PerformClick()
+                   Assert.Equal(1, grid.RowCount)
                End Sub)
     End Sub
 

@@ -73,6 +73,8 @@ Public Class RuleTests
     <InlineData(2, "50", 0, "0", "x", "5", "最大値の入力値に誤りがあります。")>
     <InlineData(2, "50", 0, "x", "30", "5", "最小値の入力値に誤りがあります")>
     <InlineData(2, "50", 0, "0", "30", "x", "増分の入力値に誤りがあります")>
+    <InlineData(2, "50", 0, "0", "30", "0", "増分の入力値に誤りがあります")>
+    <InlineData(2, "50", 0, "-40", "90", "0.1", "行数は最大500までです。")>
     <InlineData(2, "50", 0, "0", "100", "5", "最大値が計算可能範囲外です。乾球温度は-40.0001～90.0001℃の範囲です。")>
     <InlineData(2, "50", 0, "-50", "30", "5", "最小値が計算可能範囲外です。乾球温度は-40.0001～90.0001℃の範囲です。")>
     <InlineData(2, "120", 0, "0", "30", "5", "固定物性が計算可能範囲外です。相対湿度は0～100%の範囲です。")>
@@ -95,6 +97,21 @@ Public Class RuleTests
                    Dim grid = main.DataGridView1
                    Assert.Equal({"30", "25", "20", "15", "10", "5", "0"}, Enumerable.Range(0, 7).Select(Function(r) CStr(grid.Rows(r).Cells(0).Value)))
                    Assert.Equal(1, mCal)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PrintKeepsEachValueInItsColumnPastAnEmptyCell()
+        Ui.Run(Sub()
+                   Dim main = Ui.Start()
+                   Dim grid = main.DataGridView1
+                   grid.Rows.Add("25", "20")
+                   Ui.Enter(grid, 0)
+                   Dim full = Ui.Pixels(Ui.PrintFirstPage(main), Color.Green)
+                   ' The relative humidity is cleared; the row keeps its other values, green from column 3 on.
+                   grid.Rows(0).Cells(2).Value = ""
+                   Ui.Enter(grid, 0)
+                   Assert.Subset(full, Ui.Pixels(Ui.PrintFirstPage(main), Color.Green))
                End Sub)
     End Sub
 End Class

@@ -92,14 +92,23 @@ Friend Module Ui
         Return Clipboard.GetText().Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) String.Join(" ", l.Split({vbTab}, StringSplitOptions.RemoveEmptyEntries))).ToArray
     End Function
 
-    ''' <summary>Whether a printed page holds a pixel of colour.</summary>
-    Friend Function HasColour(ByVal page As Bitmap, ByVal colour As Color) As Boolean
-        For y = 0 To page.Height - 1 Step 2
+    ''' <summary>The points of a printed page that are drawn in a colour.</summary>
+    Friend Function Pixels(ByVal page As Bitmap, ByVal colour As Color) As HashSet(Of Point)
+        Dim found As New HashSet(Of Point)
+        For y = 0 To page.Height - 1
             For x = 0 To page.Width - 1
-                If page.GetPixel(x, y).ToArgb = colour.ToArgb Then Return True
+                If page.GetPixel(x, y).ToArgb = colour.ToArgb Then found.Add(New Point(x, y))
             Next
         Next
-        Return False
+        Return found
+    End Function
+
+    ''' <summary>Prints through the menu, answering the print dialog, and returns page 1 as drawn.</summary>
+    Friend Function PrintFirstPage(ByVal main As frmMair) As Bitmap
+        Dim preview As New Printing.PreviewPrintController
+        main.PrintDocument1.PrintController = preview
+        Answering(Sub() main.印刷ToolStripMenuItem.PerformClick())
+        Return CType(preview.GetPreviewPageInfo()(0).Image, Bitmap)
     End Function
 
     ''' <summary>
