@@ -39,17 +39,17 @@ Public Class frmMair
         Dim msg As String
         Dim i As Integer
         Dim dcCol() As Integer = New Integer(2) {}
-        Dim ndcCol As Integer
+        Dim rowCnt As Integer
         Dim tmp() As String = New String(10) {}
         Dim tmp2() As String = New String(10) {}
 
         '現在行の取得
-        ndcCol = DataGridView1.RowCount
+        rowCnt = DataGridView1.RowCount
         ' Once the grid holds 500 rows, only a message is shown and nothing is calculated.
-        If ndcCol >= 500 Then
+        If rowCnt >= 500 Then
             msg = "行数は最大500までです。"
             MessageBox.Show(msg, "入力エラー")
-        ElseIf ndcCol > 1 And mCal = 1 Then
+        ElseIf rowCnt > 1 And mCal = 1 Then
             Dim outMsg As String
             Dim row As Integer
             outMsg = "OK"
@@ -114,12 +114,12 @@ Public Class frmMair
 
             End If
 
-            Dim tunit As String
-            Dim waterstate As String
-            tunit = ""
-            waterstate = ""
+            Dim mWB As String
+            Dim mDP As String
+            mWB = ""
+            mDP = ""
             '関数呼び出し
-            calMair(tmp, tmp2, tunit, waterstate, outMsg)
+            calMair(tmp, tmp2, mWB, mDP, outMsg)
 
 
             If outMsg = "OK" Then
@@ -127,9 +127,9 @@ Public Class frmMair
                     ' tblData keeps the last results so the next visit can find which columns the
                     ' user changed.
                     tblData(row, i) = tmp2(i)
-                    ' Italic marks column 1 when tunit is "ice" and column 4 when waterstate is
+                    ' Italic marks column 1 when mWB is "ice" and column 4 when mDP is
                     ' "ice". Printing keeps the italic.
-                    If i = 1 And tunit = "ice" Or (i = 4 And (waterstate = "ice")) Then
+                    If i = 1 And mWB = "ice" Or (i = 4 And (mDP = "ice")) Then
                         DataGridView1.CurrentRow.Cells(i).Style.Font = New Font("MS UI Gothic", 9, FontStyle.Italic)
                     Else
                         DataGridView1.CurrentRow.Cells(i).Style.Font = New Font("MS UI Gothic", 9, FontStyle.Regular)
@@ -239,12 +239,12 @@ Public Class frmMair
     ''' Prints 60 grid rows per page, with the page count fixed on page 1. Each column is as wide as
     ''' the widest header and each text is centred in it.
     ''' </summary>
-    Private Sub PrintDoucument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim reportFont As New Font("ＭＳ 明朝", 10.5, FontStyle.Regular)
         Dim sReportFont As New Font("ＭＳ 明朝", 10.5, FontStyle.Italic)
-        Const frontMargine As Integer = 15
+        Const frontMargin As Integer = 15
         'すぺしゃる
-        Dim spOpenBracketNumer As Integer 'ヘッダー解析用　[](単位)の間のオープンブラケットの数
+        Dim openBracketIndex As Integer 'ヘッダー解析用　[](単位)の間のオープンブラケットの位置
 
         Dim lineHeight As Single = reportFont.GetHeight(e.Graphics)
         Dim y As Integer = e.MarginBounds.Y
@@ -256,22 +256,19 @@ Public Class frmMair
         'データのローカル格納
         Dim col As Integer
         Dim currentRow As Integer
-        Dim sStyle As String
-        Dim nextStyle As String
+        Dim colorName As String
+        Dim styleName As String
         Dim cellColor As Color
-        Dim samaritanSize As SizeF
+        Dim textSize As SizeF
         Dim padCode As Integer
 
         Dim maxLength As Integer
-        Dim samaritanLength As Integer
+        Dim textWidth As Integer
 
         Dim tmp() As String = New String(20) {}
         Dim tmp2() As String = New String(20) {}
-        Dim nextX As Integer
 
-        Static i As Integer = 0
-        Static totalRow As Integer = 1
-        Static currentPageSt As Integer = 0
+        Static rowsPerPage As Integer = 0
 
         '全体の行数と列数
 
@@ -280,11 +277,11 @@ Public Class frmMair
         Dim rowCnt As Integer = DataGridView1.RowCount
 
         If currentPage = 1 Then
-            currentPageSt = 60
+            rowsPerPage = 60
             ' Page count is the ceiling of rowCnt / 60. For example, 120 rows give 120 \ 60 = 2
             ' with remainder 0, so 2 pages.
-            totalPage = rowCnt \ currentPageSt
-            If rowCnt Mod currentPageSt > 0 Then
+            totalPage = rowCnt \ rowsPerPage
+            If rowCnt Mod rowsPerPage > 0 Then
                 totalPage = totalPage + 1
             End If
 
@@ -292,40 +289,39 @@ Public Class frmMair
 
 
         'カラムヘッダーのマックス長さ
-        nextX = 0
+        maxLength = 0
         For nextCol = 0 To colCnt - 1
             Dim headString As String
             headString = DataGridView1.Columns.Item(nextCol).HeaderText
 
 
-            spOpenBracketNumer = headString.IndexOf("[")
-            tmp(nextCol) = headString.Substring(0, spOpenBracketNumer)
-            tmp2(nextCol) = headString.Substring(spOpenBracketNumer, headString.Length - spOpenBracketNumer)
+            openBracketIndex = headString.IndexOf("[")
+            tmp(nextCol) = headString.Substring(0, openBracketIndex)
+            tmp2(nextCol) = headString.Substring(openBracketIndex, headString.Length - openBracketIndex)
 
-            samaritanSize = e.Graphics.MeasureString(tmp(nextCol) & System.Convert.ToChar(padCode), reportFont)
+            textSize = e.Graphics.MeasureString(tmp(nextCol) & System.Convert.ToChar(padCode), reportFont)
 
-            samaritanLength = samaritanSize.Width
+            textWidth = textSize.Width
 
-            If nextX < samaritanLength Then
-                nextX = samaritanLength
+            If maxLength < textWidth Then
+                maxLength = textWidth
             End If
 
         Next
-        ' One shared column width lets column x be frontMargine + col * maxLength without adding
+        ' One shared column width lets column x be frontMargin + col * maxLength without adding
         ' up earlier widths.
-        maxLength = nextX
-        tx = frontMargine
+        tx = frontMargin
         y = y + lineHeight
         'ヘッダー列の表示(上段)
         For nextCol = 0 To colCnt - 1
-            samaritanSize = e.Graphics.MeasureString(tmp(nextCol) & System.Convert.ToChar(padCode), reportFont)
-            samaritanLength = samaritanSize.Width
+            textSize = e.Graphics.MeasureString(tmp(nextCol) & System.Convert.ToChar(padCode), reportFont)
+            textWidth = textSize.Width
             ' Shifts right by half the spare width to centre the text. A header 40 wide in a 100
             ' column starts 30 in.
-            tx = tx + (maxLength - samaritanLength) / 2
-            e.Graphics.DrawString(tmp(nextCol), reportFont, Brushes.Black, CType(tx, Single), CType(y, Single))
+            tx = tx + (maxLength - textWidth) / 2
+            e.Graphics.DrawString(tmp(nextCol), reportFont, Brushes.Black, tx, y)
 
-            tx = frontMargine + (nextCol + 1) * maxLength
+            tx = frontMargin + (nextCol + 1) * maxLength
 
 
         Next
@@ -333,37 +329,37 @@ Public Class frmMair
 
         'ヘッダー列の表示(下段)
         y = y + lineHeight
-        tx = frontMargine
+        tx = frontMargin
 
         For nextCol = 0 To colCnt - 1
-            samaritanSize = e.Graphics.MeasureString(tmp2(nextCol) & System.Convert.ToChar(padCode), reportFont)
-            samaritanLength = samaritanSize.Width
-            tx = tx + (maxLength - samaritanLength) / 2
-            e.Graphics.DrawString(tmp2(nextCol), reportFont, Brushes.Black, CType(tx, Single), CType(y, Single))
-            tx = frontMargine + (nextCol + 1) * maxLength
+            textSize = e.Graphics.MeasureString(tmp2(nextCol) & System.Convert.ToChar(padCode), reportFont)
+            textWidth = textSize.Width
+            tx = tx + (maxLength - textWidth) / 2
+            e.Graphics.DrawString(tmp2(nextCol), reportFont, Brushes.Black, tx, y)
+            tx = frontMargin + (nextCol + 1) * maxLength
         Next
 
 
         Dim startRow As Integer
-        Dim nextRow As Integer
+        Dim endRow As Integer
         ' Case totalPage is tested first, so a one-page print ends at the last grid row instead of
         ' row 59.
         Select Case currentPage
             Case totalPage
-                startRow = (currentPage - 1) * currentPageSt
-                nextRow = rowCnt - 1
+                startRow = (currentPage - 1) * rowsPerPage
+                endRow = rowCnt - 1
 
             Case 1
                 startRow = 0
-                nextRow = currentPageSt - 1
+                endRow = rowsPerPage - 1
             Case Else
-                startRow = (currentPage - 1) * currentPageSt
-                nextRow = currentPage * currentPageSt - 1
+                startRow = (currentPage - 1) * rowsPerPage
+                endRow = currentPage * rowsPerPage - 1
 
         End Select
 
-        For currentRow = startRow To nextRow
-            tx = frontMargine
+        For currentRow = startRow To endRow
+            tx = frontMargin
             y = y + lineHeight
             For col = 0 To colCnt - 1
                 tmp(col) = DataGridView1.Rows(currentRow).Cells(col).Value
@@ -371,37 +367,37 @@ Public Class frmMair
                     cellColor = DataGridView1.Rows(currentRow).Cells(col).Style.ForeColor
                     ' Color.ToString gives "Color [Green]" or "Color [Blue]" only for the named
                     ' colours RowEnter sets. Any other colour prints black.
-                    sStyle = cellColor.ToString()
+                    colorName = cellColor.ToString()
                     Try
                         ' A cell with no font of its own throws here and is treated as Regular.
-                        nextStyle = DataGridView1.Rows(currentRow).Cells(col).Style.Font.Style.ToString
+                        styleName = DataGridView1.Rows(currentRow).Cells(col).Style.Font.Style.ToString
                     Catch ex As Exception
-                        nextStyle = "Regular"
+                        styleName = "Regular"
                     End Try
 
 
-                    If nextStyle = "Italic" Then
-                        samaritanSize = e.Graphics.MeasureString(tmp(col) & System.Convert.ToChar(padCode), sReportFont)
-                        samaritanLength = samaritanSize.Width
-                        tx = tx + (maxLength - samaritanLength) / 2
-                        If sStyle = "Color [Green]" Then
-                            e.Graphics.DrawString(tmp(col), sReportFont, Brushes.Green, CType(tx, Single), CType(y, Single))
-                        ElseIf sStyle = "Color [Blue]" Then
-                            e.Graphics.DrawString(tmp(col), sReportFont, Brushes.Blue, CType(tx, Single), CType(y, Single))
+                    If styleName = "Italic" Then
+                        textSize = e.Graphics.MeasureString(tmp(col) & System.Convert.ToChar(padCode), sReportFont)
+                        textWidth = textSize.Width
+                        tx = tx + (maxLength - textWidth) / 2
+                        If colorName = "Color [Green]" Then
+                            e.Graphics.DrawString(tmp(col), sReportFont, Brushes.Green, tx, y)
+                        ElseIf colorName = "Color [Blue]" Then
+                            e.Graphics.DrawString(tmp(col), sReportFont, Brushes.Blue, tx, y)
                         Else
-                            e.Graphics.DrawString(tmp(col), sReportFont, Brushes.Black, CType(tx, Single), CType(y, Single))
+                            e.Graphics.DrawString(tmp(col), sReportFont, Brushes.Black, tx, y)
                         End If
 
                     Else
-                        samaritanSize = e.Graphics.MeasureString(tmp(col) & System.Convert.ToChar(padCode), reportFont)
-                        samaritanLength = samaritanSize.Width
-                        tx = tx + (maxLength - samaritanLength) / 2
-                        If sStyle = "Color [Green]" Then
-                            e.Graphics.DrawString(tmp(col), reportFont, Brushes.Green, CType(tx, Single), CType(y, Single))
-                        ElseIf sStyle = "Color [Blue]" Then
-                            e.Graphics.DrawString(tmp(col), reportFont, Brushes.Blue, CType(tx, Single), CType(y, Single))
+                        textSize = e.Graphics.MeasureString(tmp(col) & System.Convert.ToChar(padCode), reportFont)
+                        textWidth = textSize.Width
+                        tx = tx + (maxLength - textWidth) / 2
+                        If colorName = "Color [Green]" Then
+                            e.Graphics.DrawString(tmp(col), reportFont, Brushes.Green, tx, y)
+                        ElseIf colorName = "Color [Blue]" Then
+                            e.Graphics.DrawString(tmp(col), reportFont, Brushes.Blue, tx, y)
                         Else
-                            e.Graphics.DrawString(tmp(col), reportFont, Brushes.Black, CType(tx, Single), CType(y, Single))
+                            e.Graphics.DrawString(tmp(col), reportFont, Brushes.Black, tx, y)
                         End If
 
                     End If
@@ -409,7 +405,7 @@ Public Class frmMair
                 End If
                 ' Resets x from the column index, for an empty cell too, so centring offsets do not
                 ' carry into the next column.
-                tx = frontMargine + (col + 1) * maxLength
+                tx = frontMargin + (col + 1) * maxLength
             Next col
         Next currentRow
 
@@ -450,11 +446,11 @@ Public Class frmMair
                     Case 0
                         ' Every header and cell is put in double quotes, and each line ends with
                         ' CRLF.
-                        sb.Append("""" & DataGridView1.Columns(i).HeaderText.ToString & """")
+                        sb.Append("""" & DataGridView1.Columns(i).HeaderText & """")
                     Case DataGridView1.Columns.Count - 1
-                        sb.Append("," & """" & DataGridView1.Columns(i).HeaderText.ToString & """" & vbCrLf)
+                        sb.Append("," & """" & DataGridView1.Columns(i).HeaderText & """" & vbCrLf)
                     Case Else
-                        sb.Append("," & """" & DataGridView1.Columns(i).HeaderText.ToString & """")
+                        sb.Append("," & """" & DataGridView1.Columns(i).HeaderText & """")
                 End Select
 
             Next i

@@ -2,12 +2,12 @@ Public Class frmTbl
 
     Private Sub btnCalTbl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalTbl.Click
         Dim msg As String
-        Dim LnewData, XV As Double
-        Dim NGF(10) As String
+        Dim fixedValue, XV As Double
+        Dim inDATA(10) As String
         Dim ix As Integer
-        Dim a, IceSt, s_value As String
+        Dim outMsg, mWB, mDP As String
         Dim i, j, k, l, count As Integer
-        Dim Fix_S(10) As String
+        Dim outDATA(10) As String
 
         ' mCal stays 0 on every early exit and becomes 1 only after the whole table is written.
         mCal = 0
@@ -25,11 +25,11 @@ Public Class frmTbl
         End If
 
         For ix = 0 To 6
-            NGF(ix) = ""
+            inDATA(ix) = ""
         Next
 
         Try
-            LnewData = CDbl(txtHData.Text)
+            fixedValue = CDbl(txtHData.Text)
         Catch ex As Exception
             msg = "固定物性の入力値に誤りがあります"
             MessageBox.Show(msg, "入力エラー")
@@ -139,37 +139,37 @@ Public Class frmTbl
         '固定物性
         Select Case i
             Case 0
-                If LnewData + cTUnit > DBKmax Or LnewData + cTUnit < DBKmin Then
+                If fixedValue + cTUnit > DBKmax Or fixedValue + cTUnit < DBKmin Then
                     msg = "固定物性が計算可能範囲外です。乾球温度は" & DBKmin - cTUnit & "～" & DBKmax - cTUnit & sTUnit & "の範囲です。"
                     MessageBox.Show(msg, "入力エラー")
                     Exit Sub
                 End If
             Case 1
-                If LnewData + cTUnit > WBKmax Or LnewData + cTUnit < WBKmin Then
+                If fixedValue + cTUnit > WBKmax Or fixedValue + cTUnit < WBKmin Then
                     msg = "固定物性が計算可能範囲外です。湿球温度は" & WBKmin - cTUnit & "～" & WBKmax - cTUnit & sTUnit & "の範囲です。"
                     MessageBox.Show(msg, "入力エラー")
                     Exit Sub
                 End If
             Case 2
-                If LnewData > RHmax Or LnewData < RHmin Then
+                If fixedValue > RHmax Or fixedValue < RHmin Then
                     msg = "固定物性が計算可能範囲外です。相対湿度は" & RHmin & "～" & RHmax & "%の範囲です。"
                     MessageBox.Show(msg, "入力エラー")
                     Exit Sub
                 End If
             Case 3
-                If LnewData > Xmax Or LnewData < Xmin Then
+                If fixedValue > Xmax Or fixedValue < Xmin Then
                     msg = "固定物性が計算可能範囲外です。絶対湿度は" & Xmin & "～" & Xmax & "%の範囲です。"
                     MessageBox.Show(msg, "入力エラー")
                     Exit Sub
                 End If
             Case 4
-                If LnewData + cTUnit > DPKmax Or LnewData + cTUnit < DPKmin Then
+                If fixedValue + cTUnit > DPKmax Or fixedValue + cTUnit < DPKmin Then
                     msg = "固定物性が計算可能範囲外です。露点温度は" & DPKmin - cTUnit & "～" & DPKmax - cTUnit & sTUnit & "の範囲です。"
                     MessageBox.Show(msg, "入力エラー")
                     Exit Sub
                 End If
             Case 5
-                If LnewData > HAmax Or LnewData < HAmin Then
+                If fixedValue > HAmax Or fixedValue < HAmin Then
                     msg = "固定物性が計算可能範囲外です。比エンタルピは" & HAmin & "～" & HAmax & "の範囲です。"
                     MessageBox.Show(msg, "入力エラー")
                     Exit Sub
@@ -205,24 +205,24 @@ Public Class frmTbl
             l = l + 1
         Loop
 
-        ' The fixed property is written once. Only NGF(j) changes per row, and all other entries
+        ' The fixed property is written once. Only inDATA(j) changes per row, and all other entries
         ' stay empty so calMair computes them.
-        NGF(i) = CStr(LnewData)
+        inDATA(i) = CStr(fixedValue)
         XV = minX
-        IceSt = ""
-        s_value = ""
+        mWB = ""
+        mDP = ""
         Do
-            NGF(j) = CStr(XV)
-            a = "OK"
+            inDATA(j) = CStr(XV)
+            outMsg = "OK"
 
-            Call calMair(NGF, Fix_S, IceSt, s_value, a)
-            If a = "OK" Then
+            Call calMair(inDATA, outDATA, mWB, mDP, outMsg)
+            If outMsg = "OK" Then
                 For ix = 0 To 7
-                    tblData(k, ix) = Fix_S(ix)
+                    tblData(k, ix) = outDATA(ix)
 
-                    ' Italic marks column 1 when IceSt is "ice" and column 4 when s_value is
+                    ' Italic marks column 1 when mWB is "ice" and column 4 when mDP is
                     ' "ice".
-                    If (ix = 1 And IceSt = "ice") Or (ix = 4 And s_value = "ice") Then
+                    If (ix = 1 And mWB = "ice") Or (ix = 4 And mDP = "ice") Then
                         frmMair.DataGridView1.Rows(k).Cells(ix).Style.Font =
                                New System.Drawing.Font("MS UI Gothic", 9, FontStyle.Italic)
                     Else
@@ -230,19 +230,19 @@ Public Class frmTbl
                                New System.Drawing.Font("MS UI Gothic", 9, FontStyle.Regular)
                     End If
 
-                    ' An empty NGF entry marks a value calMair computed rather than one the user
-                    ' gave, and it is colored. NGF(7) is never set, and VB treats Nothing = "" as
+                    ' An empty inDATA entry marks a value calMair computed rather than one the user
+                    ' gave, and it is colored. inDATA(7) is never set, and VB treats Nothing = "" as
                     ' true, so column 7 always counts as computed.
-                    If NGF(ix) = "" Then
+                    If inDATA(ix) = "" Then
                         If mXa = 0 Then
                             frmMair.DataGridView1.Rows(k).Cells(ix).Style.ForeColor = Color.Blue
                         Else
                             frmMair.DataGridView1.Rows(k).Cells(ix).Style.ForeColor = Color.Green
                         End If
-                        frmMair.DataGridView1.Rows(k).Cells(ix).Value = Fix_S(ix)
+                        frmMair.DataGridView1.Rows(k).Cells(ix).Value = outDATA(ix)
                     Else
                         frmMair.DataGridView1.Rows(k).Cells(ix).Style.ForeColor = Color.Black
-                        frmMair.DataGridView1.Rows(k).Cells(ix).Value = Fix_S(ix)
+                        frmMair.DataGridView1.Rows(k).Cells(ix).Value = outDATA(ix)
                     End If
                 Next
             End If

@@ -49,7 +49,7 @@ Module mdlMair
     Public Xmax As Double = 1.015                '絶対湿度XA  最高値
     Public Xmin As Double = 0.0                  '絶対湿度XA  最低値
     Public DPKmax As Double = 363.1501           '最高値
-    Public DPKmin As Double = 000.0 + 0.0        '最低値   霜点になる温度分界点 273.15-60=213.15とした
+    Public DPKmin As Double = 0.0                '最低値   霜点になる温度分界点 273.15-60=213.15とした
     Public HAmax As Double = 3829.0              '最高値　比エンタルピ　任意に与えた      
     Public HAmin As Double = -40.2               '最低値　比エンタルピHA　　DBK=273.15-60 RH=0の場合
     '-----------表計算用入力データ-------------
