@@ -1,7 +1,7 @@
 Public Class clsMAir
     ''' <summary>
-    ''' Only methods that read this field follow it. Many methods below write 101.325 directly, so
-    ''' changing Patm alone does not change every result.
+    ''' Atmospheric pressure for every method. Only the ice psychrometer slope 0.059072475 in
+    ''' FWB_DBXa (0.000583 × 101.325) carries it as a number.
     ''' </summary>
     Dim Patm As Double = 101.325  'in kpa
     ''' <summary>
@@ -141,10 +141,10 @@ Public Class clsMAir
         ' instead of 0.000662.
         Dim loc0 As Double, loc1 As Double
 
-        loc1 = X * 101.325 / (0.62198 + X)	 ' vapor pressure
+        loc1 = X * Patm / (0.62198 + X)	 ' vapor pressure
         loc0 = 0.000583
 
-        Return (Me.FPsi_T(WBK) - loc1) / (loc0 * 101.325) + WBK
+        Return (Me.FPsi_T(WBK) - loc1) / (loc0 * Patm) + WBK
     End Function
     ''' <summary>
     ''' Calculate temperature of dry bulb of air (K) for given temperature of wet bulb of air (K) and moist air enthalpy (kj/kg) of air, above 273,15 K
@@ -540,7 +540,7 @@ Public Class clsMAir
 
         If x <= 0.0 Then Return 0.0
 
-        loc0 = 101.325 * x / (0.62198 + x)	 '' pull out the P (kPa)
+        loc0 = Patm * x / (0.62198 + x)	 '' pull out the P (kPa)
         Return Me.FTs_P(loc0)
     End Function
     ''' <summary>
@@ -555,7 +555,7 @@ Public Class clsMAir
 
         If x <= 0.0 Then Return 0.0
 
-        loc0 = 101.325 * x / (0.62198 + x)	 '' pull out the P (kPa)
+        loc0 = Patm * x / (0.62198 + x)	 '' pull out the P (kPa)
         Return Me.FTsi_P(loc0)
     End Function
     ''' <summary>
@@ -662,15 +662,15 @@ Public Class clsMAir
 
         loc5 = Me.FPs_T(DBK)
         ' The saturation humidity at DB, which is the X for WB = DB, is the first secant point.
-        loc1 = 0.62198 * loc5 / (101.325 - loc5)
+        loc1 = 0.62198 * loc5 / (Patm - loc5)
 
         loc0 = 0.0000000025733143 * DBK ^ 5 - 0.0000036968429 * DBK ^ 4 + 0.0020953733 * DBK ^ 3 - 0.58477299 * DBK ^ 2 + 80.361559 * DBK - 4353.8847
         loc7 = 0.000662
 
         loc2 = DBK - loc0
         loc5 = Me.FPs_T(loc2)
-        loc3 = loc5 - loc7 * 101.325 * (DBK - loc2)
-        loc8 = 0.62198 * loc3 / (101.325 - loc3)
+        loc3 = loc5 - loc7 * Patm * (DBK - loc2)
+        loc8 = 0.62198 * loc3 / (Patm - loc3)
         loc4 = -loc0 / (loc8 - loc1)
 
         Do
@@ -678,8 +678,8 @@ Public Class clsMAir
             loc1 = loc8
             loc2 = loc0 + loc2
             loc5 = Me.FPs_T(loc2)
-            loc3 = loc5 - loc7 * 101.325 * (DBK - loc2)
-            loc8 = 0.62198 * loc3 / (101.325 - loc3)
+            loc3 = loc5 - loc7 * Patm * (DBK - loc2)
+            loc8 = 0.62198 * loc3 / (Patm - loc3)
             loc4 = loc0 / (loc8 - loc1)
         Loop Until Math.Abs(loc8 - X) / loc6 < 0.0001
 
@@ -705,7 +705,7 @@ Public Class clsMAir
         End If
         '' get the partial pressure for reference - at DB
         loc5 = Me.FPsi_T(DBK)
-        loc1 = 0.62198 * loc5 / (101.325 - loc5)
+        loc1 = 0.62198 * loc5 / (Patm - loc5)
         '' initial guess for incremental dry bulb temp. change, ddb
         '' based on the Antoine equation for psat gas
         loc0 = -0.00000026685705 * DBK ^ 4 + 0.00028419647 * DBK ^ 3 - 0.11142228 * DBK ^ 2 + 19.153875 * DBK - 1222.1027
@@ -713,8 +713,8 @@ Public Class clsMAir
 
         loc2 = DBK - loc0
         loc5 = Me.FPsi_T(loc2)
-        loc3 = loc5 - loc7 * 101.325 * (DBK - loc2)
-        loc8 = 0.62198 * loc3 / (101.325 - loc3)
+        loc3 = loc5 - loc7 * Patm * (DBK - loc2)
+        loc8 = 0.62198 * loc3 / (Patm - loc3)
         loc4 = loc0 / (loc8 - loc1)
 
         Do
@@ -722,8 +722,8 @@ Public Class clsMAir
             loc1 = loc8
             loc2 = loc0 + loc2
             loc5 = Me.FPsi_T(loc2)
-            loc3 = loc5 - loc7 * 101.325 * (DBK - loc2)
-            loc8 = 0.62198 * loc3 / (101.325 - loc3)
+            loc3 = loc5 - loc7 * Patm * (DBK - loc2)
+            loc8 = 0.62198 * loc3 / (Patm - loc3)
             loc4 = loc0 / (loc8 - loc1)
         Loop Until Math.Abs(loc8 - X) / loc6 < 0.0001
         Return loc2
@@ -765,7 +765,7 @@ Public Class clsMAir
 
         loc4 = Me.FPs_T(loc1)
         ' RH = 100·Pv/Ps(DB), with Pv = Patm·X/(0.62198 + X).
-        loc6 = loc10 * 101.325 / ((0.62198 + loc10) * loc4) * 100.0	 ''//	kPa, %	   end of initial guess
+        loc6 = loc10 * Patm / ((0.62198 + loc10) * loc4) * 100.0	 ''//	kPa, %	   end of initial guess
 
         loc7 = loc0 / (loc6 - loc5)	 ''//	   I guess that dTWB/dRH = dTWB/dPVW * dPVW/dRH
 
@@ -779,7 +779,7 @@ Public Class clsMAir
             loc10 = loc11 - (1.005 + 1.846 * loc11) * (loc1 - WBK) / (2501.0 + 1.846 * (loc1 - 273.15) - loc3)
 
             loc4 = Me.FPs_T(loc1)
-            loc6 = loc10 * 101.325 / ((0.62198 + loc10) * loc4) * 100.0
+            loc6 = loc10 * Patm / ((0.62198 + loc10) * loc4) * 100.0
             loc7 = loc0 / (loc5 - loc6)
 
         Loop Until Math.Abs(loc5 - RH) / loc9 < 0.00001
@@ -818,13 +818,13 @@ Public Class clsMAir
         loc10 = loc11 - (1.005 + 1.846 * loc11) * (loc2 - WBK) / (2501.0 + 1.846 * (loc2 - 273.15) - loc3)
 
         loc4 = Me.FPs_T(loc2)
-        loc5 = loc10 * 101.325 / ((0.62198 + loc10) * loc4) * 100.0
+        loc5 = loc10 * Patm / ((0.62198 + loc10) * loc4) * 100.0
 
         loc1 = loc2 + loc0
         loc10 = loc11 - (1.005 + 1.846 * loc11) * (loc1 - WBK) / (2501.0 + 1.846 * (loc1 - 273.15) - loc3)
 
         loc4 = Me.FPs_T(loc1)
-        loc6 = loc10 * 101.325 / ((0.62198 + loc10) * loc4) * 100.0	 ''//	kPa, %	   end of initial guess
+        loc6 = loc10 * Patm / ((0.62198 + loc10) * loc4) * 100.0	 ''//	kPa, %	   end of initial guess
 
         loc7 = loc0 / (loc6 - loc5)	 ''//	   I guess that dTWB/dRH = dTWB/dPVW * dPVW/dRH
 
@@ -839,7 +839,7 @@ Public Class clsMAir
             loc10 = loc11 - (1.005 + 1.846 * loc11) * (loc1 - WBK) / (2501.0 + 1.846 * (loc1 - 273.15) - loc3)
 
             loc4 = Me.FPs_T(loc1)
-            loc6 = loc10 * 101.325 / ((0.62198 + loc10) * loc4) * 100.0
+            loc6 = loc10 * Patm / ((0.62198 + loc10) * loc4) * 100.0
             loc7 = loc0 / (loc5 - loc6)
 
         Loop Until Math.Abs(loc5 - RH) / loc9 < 0.00001
@@ -876,7 +876,7 @@ Public Class clsMAir
 
         loc0 = loc3 + loc1
         loc12 = Me.FPs_T(loc0)
-        loc8 = loc6 - loc2 * 101.325 * (loc0 - WBK)
+        loc8 = loc6 - loc2 * Patm * (loc0 - WBK)
         loc9 = loc8 / loc12 * 100.0	 ''//	   end of initial guess
 
         loc7 = loc1 / (loc9 - loc10)	 ''//	   I guess that dTWB/dRH = dTWB/dPVW * dPVW/dRH
@@ -889,7 +889,7 @@ Public Class clsMAir
             loc10 = loc9
             loc0 = loc1 + loc0
             loc12 = Me.FPs_T(loc0)
-            loc8 = loc6 - loc2 * 101.325 * (loc0 - WBK)
+            loc8 = loc6 - loc2 * Patm * (loc0 - WBK)
             loc9 = loc8 / loc12 * 100.0
             loc7 = loc1 / (loc10 - loc9)
 
@@ -936,8 +936,8 @@ Public Class clsMAir
                 End If
                 ' This goes negative for a large DB - WB. FDB_WBHA relies on that sign when it
                 ' halves its steps.
-                loc5 = loc7 - loc0 * 101.325 * (DBK - WBK)	 ''//	   kPa
-                loc2 = 0.62198 * loc5 / (101.325 - loc5)
+                loc5 = loc7 - loc0 * Patm * (DBK - WBK)	 ''//	   kPa
+                loc2 = 0.62198 * loc5 / (Patm - loc5)
         End Select
 
         Return loc2
@@ -968,7 +968,7 @@ Public Class clsMAir
         Dim loc0 As Double, loc1 As Double
 
         loc0 = Me.FPs_T(TK)	 ''//	   get reference Psat at DBT
-        loc1 = 101.325 * X / (0.62198 + X)	 ''//	   vap press of moist air
+        loc1 = Patm * X / (0.62198 + X)	 ''//	   vap press of moist air
 
         Return loc1 / loc0 * 100.0
     End Function
@@ -1067,11 +1067,11 @@ Public Class clsMAir
                     loc11 = loc12 - 0.059072475 * (DBK - loc2)
                     ' X at or below this means the wet bulb is at or below 273.15 K, which selects
                     ' the ice path.
-                    loc6 = 0.62198 * loc11 / (101.325 - loc11)
+                    loc6 = 0.62198 * loc11 / (Patm - loc11)
                 End If
                 If (DBK <= 273.15 Or loc6 >= X) And nWB = "ice" Then	''//	   compute
                     loc12 = Me.FPsi_T(DBK)
-                    loc6 = 0.62198 * loc12 / (101.325 - loc12)
+                    loc6 = 0.62198 * loc12 / (Patm - loc12)
 
                     '	   atmospheric pressure	 101.325 kPa
 
@@ -1079,8 +1079,8 @@ Public Class clsMAir
                     loc10 = 0.000583
                     loc1 = DBK - loc0
                     loc12 = Me.FPsi_T(loc1)
-                    loc2 = loc12 - loc10 * 101.325 * (DBK - loc1)
-                    loc5 = 0.62198 * loc2 / (101.325 - loc2)
+                    loc2 = loc12 - loc10 * Patm * (DBK - loc1)
+                    loc5 = 0.62198 * loc2 / (Patm - loc2)
                     loc3 = loc0 / (loc5 - loc6)
 
                     Do
@@ -1088,22 +1088,22 @@ Public Class clsMAir
                         loc6 = loc5
                         loc1 = loc0 + loc1
                         loc12 = Me.FPsi_T(loc1)
-                        loc2 = loc12 - loc10 * 101.325 * (DBK - loc1)
-                        loc5 = 0.62198 * loc2 / (101.325 - loc2)
+                        loc2 = loc12 - loc10 * Patm * (DBK - loc1)
+                        loc5 = 0.62198 * loc2 / (Patm - loc2)
                         loc3 = loc0 / (loc5 - loc6)
                     Loop Until Math.Abs(loc5 - X) / loc9 < 0.0001
 
                 Else
                     loc12 = Me.FPs_T(DBK)
-                    loc6 = 0.62198 * loc12 / (101.325 - loc12)
+                    loc6 = 0.62198 * loc12 / (Patm - loc12)
 
                     loc0 = 0.0000000025733143 * DBK ^ 5 - 0.0000036968429 * DBK ^ 4 + 0.0020953733 * DBK ^ 3 - 0.58477299 * DBK ^ 2 + 80.361559 * DBK - 4353.8847
                     loc10 = 0.000662	 ''//	   kPa/k
                     loc1 = DBK - loc0
                     loc12 = Me.FPs_T(loc1)
-                    loc2 = loc12 - loc10 * 101.325 * (DBK - loc1)
+                    loc2 = loc12 - loc10 * Patm * (DBK - loc1)
 
-                    loc5 = 0.62198 * loc2 / (101.325 - loc2)
+                    loc5 = 0.62198 * loc2 / (Patm - loc2)
                     loc3 = -loc0 / (loc5 - loc6)
 
                     Do
@@ -1111,8 +1111,8 @@ Public Class clsMAir
                         loc6 = loc5
                         loc1 = loc0 + loc1
                         loc12 = Me.FPs_T(loc1)
-                        loc2 = loc12 - loc10 * 101.325 * (DBK - loc1)
-                        loc5 = 0.62198 * loc2 / (101.325 - loc2)
+                        loc2 = loc12 - loc10 * Patm * (DBK - loc1)
+                        loc5 = 0.62198 * loc2 / (Patm - loc2)
                         loc3 = loc0 / (loc5 - loc6)
                     Loop Until Math.Abs(loc5 - X) / loc9 < 0.0001
                 End If
@@ -1133,7 +1133,7 @@ Public Class clsMAir
         ' For DPK ≤ 0 this returns 0.0; otherwise it gives saturation humidity over water at DPK.
         If DPK <= 0.0 Then Return 0.0
         loc0 = Me.FPs_T(DPK)
-        Return 0.62198 * loc0 / (101.325 - loc0)
+        Return 0.62198 * loc0 / (Patm - loc0)
     End Function
     ''' <summary>
     ''' Calculate mass fraction of water vapor in air (kg/kg) given dew point temperature (K) below pure water freezing point
@@ -1147,7 +1147,7 @@ Public Class clsMAir
         ' This is the same as FXs_DP, over ice.
         If DPK <= 0.0 Then Return 0.0
         loc0 = Me.FPsi_T(DPK)
-        Return 0.62198 * loc0 / (101.325 - loc0)
+        Return 0.62198 * loc0 / (Patm - loc0)
     End Function
     ''' <summary>
     ''' Calculate the moist air enthalpy above 0 °C given dry bulb temperature (K) and humidity ratio (kg/Kg)
@@ -1207,7 +1207,7 @@ Public Class clsMAir
                 loc3 = loc0 + 273.15
 
             Case 1
-                loc5 = X * 101.325 / (0.62198 + X)	 ' vapor pressure
+                loc5 = X * Patm / (0.62198 + X)	 ' vapor pressure
 
                 If WBK > 273.15 Or Not nWB = "ice" Then
                     loc1 = 0.000662
@@ -1217,7 +1217,7 @@ Public Class clsMAir
                     loc2 = Me.FPsi_T(WBK)
                 End If
 
-                loc3 = (loc2 - loc5) / (loc1 * 101.325) + WBK
+                loc3 = (loc2 - loc5) / (loc1 * Patm) + WBK
 
         End Select
 
@@ -1337,7 +1337,7 @@ Public Class clsMAir
                     loc13 = loc14 - (1.005 + 1.846 * loc14) * (loc2 - WBK) / (2501.0 + 1.846 * (loc2 - 273.15) - loc3)
                     ' get reference Psat at DBT
                     loc5 = Me.FPs_T(loc2)
-                    loc6 = loc13 * 101.325 / ((0.62198 + loc13) * loc5) * 100.0	 ''//	kPa, %
+                    loc6 = loc13 * Patm / ((0.62198 + loc13) * loc5) * 100.0	 ''//	kPa, %
                 End If
 
 
@@ -1346,7 +1346,7 @@ Public Class clsMAir
 
                 ' get reference Psat at dbt
                 loc5 = Me.FPs_T(loc1)
-                loc7 = loc13 * 101.325 / ((0.62198 + loc13) * loc5) * 100.0	 ''//	kPa, %	   end of initial guess
+                loc7 = loc13 * Patm / ((0.62198 + loc13) * loc5) * 100.0	 ''//	kPa, %	   end of initial guess
 
                 loc4 = loc0 / (loc7 - loc6)	 ''//	   I guess that dTWB/dRH = dTWB/dPVW * dPVW/dRH
 
@@ -1361,7 +1361,7 @@ Public Class clsMAir
 
                     ' get reference Psat at dbt
                     loc5 = Me.FPs_T(loc1)
-                    loc7 = loc13 * 101.325 / ((0.62198 + loc13) * loc5) * 100.0
+                    loc7 = loc13 * Patm / ((0.62198 + loc13) * loc5) * 100.0
                     loc4 = loc0 / (loc6 - loc7)
 
                 Loop Until Math.Abs(loc6 - RH) / loc8 < 0.00001
@@ -1381,7 +1381,7 @@ Public Class clsMAir
 
                     ' initial guess
                     loc5 = Me.FPs_T(loc2)
-                    loc12 = loc9 - loc11 * 101.325 * (loc2 - WBK)	 ''//	   kPa
+                    loc12 = loc9 - loc11 * Patm * (loc2 - WBK)	 ''//	   kPa
 
                     ' The first RH of the ice branch is 100·Psi(WB)/Ps(WB). It is below 100 %
                     ' under freezing, unlike the literal 100 of the water branch.
@@ -1390,7 +1390,7 @@ Public Class clsMAir
 
                 loc1 = loc2 + loc0
                 loc5 = Me.FPs_T(loc1)
-                loc12 = loc9 - loc11 * 101.325 * (loc1 - WBK)
+                loc12 = loc9 - loc11 * Patm * (loc1 - WBK)
                 loc7 = loc12 / loc5 * 100.0	 ''//	   end of initial guess
 
                 loc4 = loc0 / (loc7 - loc6)	 ''//	   I guess that dTWB/dRH = dTWB/dPVW * dPVW/dRH
@@ -1405,7 +1405,7 @@ Public Class clsMAir
                     loc6 = loc7
                     loc1 = loc0 + loc1
                     loc5 = Me.FPs_T(loc1)
-                    loc12 = loc9 - loc11 * 101.325 * (loc1 - WBK)	 ''//	   kPa
+                    loc12 = loc9 - loc11 * Patm * (loc1 - WBK)	 ''//	   kPa
                     loc7 = loc12 / loc5 * 100.0	 ''//	   % which is recalcuated value
                     loc4 = loc0 / (loc6 - loc7)
 
@@ -1425,7 +1425,7 @@ Public Class clsMAir
         ' above zero. Example: X = 0.01 and RH = 80 give 1.603/0.8 ≈ 2.004 kPa.
         Dim loc0 As Double, loc1 As Double
 
-        loc0 = X * 101.325 / (0.62198 + X)	 ''//	   vapor Pres of moist air, kPa
+        loc0 = X * Patm / (0.62198 + X)	 ''//	   vapor Pres of moist air, kPa
         loc1 = loc0 / (0.01 * RH)	 ''//	   saturation vapor Pres, kPa
         Return Me.FTs_P(loc1)	 ''//	   Calculate Temp of the saturated vapor of Water, kelvin
     End Function
@@ -1459,7 +1459,7 @@ Public Class clsMAir
 
         loc0 = (H - 2501.0 * loc7) / (1.005 + 1.846 * loc7) + 273.15	 ''//	   in kelvin
         loc5 = Me.FPs_T(loc0)	 ''//	   ref pressure, kPa
-        loc6 = loc7 * 101.325 / ((0.62198 + loc7) * loc5) * 100.0	 ''//	   kPa, %
+        loc6 = loc7 * Patm / ((0.62198 + loc7) * loc5) * 100.0	 ''//	   kPa, %
         ' At fixed H, raising DB lowers X and raises Ps, so RH falls. The first 1 K step therefore
         ' goes up when RH is too high and down otherwise.
         If loc6 > RH Then
@@ -1473,7 +1473,7 @@ Public Class clsMAir
         loc7 = (H - (loc0 - 273.15) * 1.005) / (2501.0 + 1.846 * (loc0 - 273.15))
         loc5 = Me.FPs_T(loc0)	 ''//	   ref pressure, kPa
 
-        loc8 = loc7 * 101.325 / ((0.62198 + loc7) * loc5) * 100.0	 ''//	   kPa, %
+        loc8 = loc7 * Patm / ((0.62198 + loc7) * loc5) * 100.0	 ''//	   kPa, %
 
         loc4 = loc1 / (loc8 - loc6)
 
@@ -1487,7 +1487,7 @@ Public Class clsMAir
             loc7 = (H - (loc0 - 273.15) * 1.005) / (2501.0 + 1.846 * (loc0 - 273.15))
             loc5 = Me.FPs_T(loc0)	 ''//	   ref pressure, kPa
 
-            loc8 = loc7 * 101.325 / ((0.62198 + loc7) * loc5) * 100.0	 ''//	   kPa, %
+            loc8 = loc7 * Patm / ((0.62198 + loc7) * loc5) * 100.0	 ''//	   kPa, %
 
             loc4 = loc1 / (loc8 - loc6)
 
