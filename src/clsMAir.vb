@@ -14,14 +14,14 @@ Public Class clsMAir
     Public Function FDB_WBswXa(ByRef WBK As Double, ByRef X As Double) As Double
         ' Inverts the psychrometer equation Pv = Ps(WB) - 0.000662·Patm·(DB - WB) for DB, using
         ' water saturation at WB. DB appears only linearly, so no iteration is needed.
-        Dim loc0 As Double, loc1 As Double, loc2 As Double
+        Dim coef As Double, pv As Double, ps As Double
         ' This inverts X = 0.62198·Pv/(Patm - Pv). Example: X = 0.01 gives Pv = 1.01325/0.63198 ≈
         ' 1.603 kPa.
-        loc1 = X * Patm / (0.62198 + X)
-        loc0 = 0.000662
-        loc2 = Me.FPs_T(WBK)
+        pv = X * Patm / (0.62198 + X)
+        coef = 0.000662
+        ps = Me.FPs_T(WBK)
         ' An X above saturation at WB gives a DB below WB.
-        Return (loc2 - loc1) / (loc0 * Patm) + WBK
+        Return (ps - pv) / (coef * Patm) + WBK
     End Function
     ''' <summary>
     ''' Calculate temperature of dry bulb of air (K) for given temperature of wet bulb of air (K) and relative humidity (%), wet bulb over ice
@@ -94,19 +94,19 @@ Public Class clsMAir
         ' Closed form of the energy balance X = Xs - (1.005 + 1.846·Xs)(t - tw)/(2501 + 1.846·t -
         ' hw). With a = (1.005 + 1.846·Xs)/(Xs - X), solving for t gives t = (2501 + a·tw - hw)/(a
         ' - 1.846), in °C.
-        Dim loc0 As Double, loc1 As Double, loc2 As Double, loc3 As Double
+        Dim dbC As Double, wbC As Double, hw As Double, xs As Double, a As Double
 
-        loc1 = WBK - 273.15
+        wbC = WBK - 273.15
 
-        loc3 = Me.FXs_T(WBK)
+        xs = Me.FXs_T(WBK)
         ' hw is the enthalpy of liquid water at the wet bulb, 4.186 times tw in °C.
-        loc2 = 4.186 * (WBK - 273.15)
+        hw = 4.186 * (WBK - 273.15)
         ' X equal to Xs(WB) makes this denominator zero. In Double arithmetic that gives an
         ' infinity, and the returned temperature is NaN.
-        loc3 = (1.005 + 1.846 * loc3) / (loc3 - X)
-        loc0 = (2501.0 + loc3 * loc1 - loc2) / (loc3 - 1.846)
+        a = (1.005 + 1.846 * xs) / (xs - X)
+        dbC = (2501.0 + a * wbC - hw) / (a - 1.846)
 
-        Return loc0 + 273.15
+        Return dbC + 273.15
     End Function
     ''' <summary>
     ''' Calculate temperature of dry bulb of air (K) for given temperature of wet bulb of air (K) and mass fraction  of water in air (kg/kg)
@@ -118,16 +118,16 @@ Public Class clsMAir
     Public Function FDB_WBtiXa(ByRef WBK As Double, ByRef X As Double) As Double
         ' This is the same closed form with the enthalpy of ice. Example: tw = -5 °C gives hw =
         ' 2.093·(-5) - 333.5 = -343.965 kJ/kg.
-        Dim loc0 As Double, loc1 As Double, loc2 As Double, loc3 As Double
+        Dim dbC As Double, wbC As Double, hw As Double, xs As Double, a As Double
 
-        loc1 = WBK - 273.15
+        wbC = WBK - 273.15
 
-        loc3 = Me.FXs_T(WBK)
-        loc2 = 2.093 * (WBK - 273.15) - 333.5
-        loc3 = (1.005 + 1.846 * loc3) / (loc3 - X)
-        loc0 = (2501.0 + loc3 * loc1 - loc2) / (loc3 - 1.846)
+        xs = Me.FXs_T(WBK)
+        hw = 2.093 * (WBK - 273.15) - 333.5
+        a = (1.005 + 1.846 * xs) / (xs - X)
+        dbC = (2501.0 + a * wbC - hw) / (a - 1.846)
 
-        Return loc0 + 273.15
+        Return dbC + 273.15
     End Function
     ''' <summary>
     ''' Calculate temperature of dry bulb of air (K) for given temperature of wet bulb of air (K) and mass fraction  of water in air (kg/kg)
@@ -139,12 +139,12 @@ Public Class clsMAir
     Public Function FDB_WBsiXa(ByRef WBK As Double, ByRef X As Double) As Double
         ' Ice form of the same inversion: ice saturation at WB and a coefficient of 0.000583
         ' instead of 0.000662.
-        Dim loc0 As Double, loc1 As Double
+        Dim coef As Double, pv As Double
 
-        loc1 = X * Patm / (0.62198 + X)	 ' vapor pressure
-        loc0 = 0.000583
+        pv = X * Patm / (0.62198 + X)	 ' vapor pressure
+        coef = 0.000583
 
-        Return (Me.FPsi_T(WBK) - loc1) / (loc0 * Patm) + WBK
+        Return (Me.FPsi_T(WBK) - pv) / (coef * Patm) + WBK
     End Function
     ''' <summary>
     ''' Calculate temperature of dry bulb of air (K) for given temperature of wet bulb of air (K) and moist air enthalpy (kj/kg) of air, above 273,15 K
@@ -355,15 +355,15 @@ Public Class clsMAir
     Public Function FXa_DBWBtw(ByRef DBK As Double, ByRef WBK As Double) As Double
         ' Energy balance between air at DB and saturated air at WB, with liquid water added at WB.
         ' Temperatures are converted to °C first.
-        Dim loc0 As Double, loc1 As Double, loc2 As Double, loc3 As Double
-        loc0 = DBK - 273.15
-        loc2 = WBK - 273.15
-        loc1 = 4.186 * loc2
-        loc3 = Me.FXs_T(WBK)
+        Dim dbC As Double, hw As Double, wbC As Double, xs As Double
+        dbC = DBK - 273.15
+        wbC = WBK - 273.15
+        hw = 4.186 * wbC
+        xs = Me.FXs_T(WBK)
 
         ' Example: DB 30 °C, WB 20 °C, Xs = 0.0147 gives 0.0147 - 1.03214·10/2472.66 ≈ 0.01053. A
         ' large enough DB - WB makes the result negative, which the enthalpy searches test for.
-        Return loc3 - (1.005 + 1.846 * loc3) * (loc0 - loc2) / (2501.0 + 1.846 * loc0 - loc1)
+        Return xs - (1.005 + 1.846 * xs) * (dbC - wbC) / (2501.0 + 1.846 * dbC - hw)
     End Function
     ''' <summary>
     ''' Calculate mass fraction of water vapor in air at standard atmospheric pressure (kg/kg), given dry bulb (K) and wet bulb (K) temperature values (K), below 273.15 K
@@ -373,14 +373,14 @@ Public Class clsMAir
     ''' <returns>Mas fraction of water vapour in air (kg/kg)</returns>
     ''' <remarks></remarks>
     Public Function FXa_DBWBti(ByRef DBK As Double, ByRef WBK As Double) As Double
-        Dim loc0 As Double, loc1 As Double, loc2 As Double, loc3 As Double
-        loc0 = DBK - 273.15
-        loc2 = WBK - 273.15
+        Dim dbC As Double, hw As Double, wbC As Double, xs As Double
+        dbC = DBK - 273.15
+        wbC = WBK - 273.15
         ' The enthalpy of ice replaces that of water at WB, but Xs is still taken over water.
-        loc1 = 2.093 * loc2 - 333.5
-        loc3 = Me.FXs_T(WBK)
+        hw = 2.093 * wbC - 333.5
+        xs = Me.FXs_T(WBK)
 
-        Return loc3 - (1.005 + 1.846 * loc3) * (loc0 - loc2) / (2501.0 + 1.846 * loc0 - loc1)
+        Return xs - (1.005 + 1.846 * xs) * (dbC - wbC) / (2501.0 + 1.846 * dbC - hw)
     End Function
     ''' <summary>
     ''' Calculate mass fraction of water vapor in air at standard atmospheric pressure (kg/kg), given dry bulb (K) and wet bulb (K) temperature values (K), 
@@ -392,13 +392,13 @@ Public Class clsMAir
     Public Function FXa_DBWBsw(ByRef DBK As Double, ByRef WBK As Double) As Double
         ' Psychrometer form: 0.000662·101.325 ≈ 0.0671 kPa per K of DB - WB, followed by X =
         ' 0.62198·Pv/(Patm - Pv).
-        Dim loc0 As Double, loc1 As Double, loc2 As Double
+        Dim coef As Double, pv As Double, ps As Double
 
-        loc2 = Me.FPs_T(WBK)
-        loc0 = 0.000662
-        loc1 = loc2 - loc0 * Patm * (DBK - WBK)
+        ps = Me.FPs_T(WBK)
+        coef = 0.000662
+        pv = ps - coef * Patm * (DBK - WBK)
 
-        Return 0.62198 * loc1 / (Patm - loc1)
+        Return 0.62198 * pv / (Patm - pv)
     End Function
     ''' <summary>
     ''' Calculate mass fraction of water vapor in air at standard atmospheric pressure (kg/kg), given dry bulb (K) and wet bulb (K) temperature values (K), below 273.15 K in enginnering condition
@@ -408,14 +408,14 @@ Public Class clsMAir
     ''' <returns>Mass fraction of water vapor in air (kg/kg)</returns>
     ''' <remarks></remarks>
     Public Function FXa_DBWBsi(ByRef DBK As Double, ByRef WBK As Double) As Double
-        Dim loc0 As Double, loc1 As Double, loc2 As Double
+        Dim coef As Double, pv As Double, ps As Double
 
-        loc2 = Me.FPsi_T(WBK)
+        ps = Me.FPsi_T(WBK)
         ' The ice coefficient gives 0.000583·101.325 ≈ 0.0591 kPa per K of depression.
-        loc0 = 0.000583
-        loc1 = loc2 - loc0 * Patm * (DBK - WBK)
+        coef = 0.000583
+        pv = ps - coef * Patm * (DBK - WBK)
 
-        Return 0.62198 * loc1 / (Patm - loc1)
+        Return 0.62198 * pv / (Patm - pv)
     End Function
     ''' <summary>
     ''' Calculate the mass fraction of water vapor in air (kg/kg) given the dry bulb temperature values (K) and relative humidity (%)
@@ -427,10 +427,10 @@ Public Class clsMAir
     Public Function FXa_DBRH(ByRef DBK As Double, ByRef RH As Double) As Double
         ' Pv = Ps(DB)·RH/100. Example: Ps = 2.0 kPa and RH = 50 give Pv = 1.0 kPa and X =
         ' 0.62198/100.325 ≈ 0.0062.
-        Dim loc0 As Double
+        Dim ps As Double
 
-        loc0 = Me.FPs_T(DBK)
-        Return 0.62198 * loc0 * 0.01 * RH / (Patm - loc0 * 0.01 * RH)
+        ps = Me.FPs_T(DBK)
+        Return 0.62198 * ps * 0.01 * RH / (Patm - ps * 0.01 * RH)
     End Function
     ''' <summary>
     ''' Calculate the saturated vapor pressure (kPa) given the temperature (K) above Wet bulb 273.15 K
@@ -442,9 +442,9 @@ Public Class clsMAir
         ' Saturation pressure over liquid water in kPa, from a fitted ln P expression in TK. TK
         ' must be positive because of 1/TK and Log. Every RH in this class is computed against
         ' this curve, including the ice variants.
-        Dim loc0 As Double
-        loc0 = -5800.2206 / TK - 5.516256 - 0.048640239 * TK + 0.000041764768 * TK ^ 2 - 0.000000014452093 * TK ^ 3 + 6.5459673 * Math.Log(TK)
-        Return Math.Exp(loc0)
+        Dim lnPs As Double
+        lnPs = -5800.2206 / TK - 5.516256 - 0.048640239 * TK + 0.000041764768 * TK ^ 2 - 0.000000014452093 * TK ^ 3 + 6.5459673 * Math.Log(TK)
+        Return Math.Exp(lnPs)
     End Function
     ''' <summary>
     ''' Calculate saturated vapor pressure (kPa) given the temperature (K) below wet bulb 273.15 K 
@@ -453,11 +453,11 @@ Public Class clsMAir
     ''' <returns>Saturated vapor pressure (kPa)</returns>
     ''' <remarks></remarks>
     Private Function FPsi_T(ByRef TK As Double) As Double
-        Dim loc0 As Double
+        Dim lnPs As Double
 
         ' This is the same form over ice, with an extra TK^4 term.
-        loc0 = -5674.5359 / TK - 0.51523058 - 0.009677843 * TK + 0.00000062215701 * TK ^ 2 + 0.0000000020747825 * TK ^ 3 - 0.0000000000009484024 * TK ^ 4 + 4.1635019 * Math.Log(TK)
-        Return Math.Exp(loc0)
+        lnPs = -5674.5359 / TK - 0.51523058 - 0.009677843 * TK + 0.00000062215701 * TK ^ 2 + 0.0000000020747825 * TK ^ 3 - 0.0000000000009484024 * TK ^ 4 + 4.1635019 * Math.Log(TK)
+        Return Math.Exp(lnPs)
     End Function
     ''' <summary>
     ''' Calculate temperature (K) of the saturated vapor of pure water given its pressure (kPa)
@@ -470,13 +470,13 @@ Public Class clsMAir
         ' above 0.6112128546048 kPa use the first fit and the rest the second. At P = 1 kPa (ln P
         ' = 0) they give 280.12147 K and 280.12143 K, so the two branches nearly agree. P must be
         ' positive.
-        Dim loc0 As Double
+        Dim lnP As Double
         If P > 0.6112128546048 Then
-            loc0 = Math.Log(P)
-            Return 0.000031563162 * loc0 ^ 6 + 0.00012367356 * loc0 ^ 5 + 0.0037121246 * loc0 ^ 4 + 0.053467874 * loc0 ^ 3 + 0.85327909 * loc0 ^ 2 + 14.568256 * loc0 + 280.12147
+            lnP = Math.Log(P)
+            Return 0.000031563162 * lnP ^ 6 + 0.00012367356 * lnP ^ 5 + 0.0037121246 * lnP ^ 4 + 0.053467874 * lnP ^ 3 + 0.85327909 * lnP ^ 2 + 14.568256 * lnP + 280.12147
         Else
-            loc0 = Math.Log(P)
-            Return 0.0000051851093 * loc0 ^ 6 + 0.00017170359 * loc0 ^ 5 + 0.0032965345 * loc0 ^ 4 + 0.053355678 * loc0 ^ 3 + 0.85288026 * loc0 ^ 2 + 14.567988 * loc0 + 280.12143
+            lnP = Math.Log(P)
+            Return 0.0000051851093 * lnP ^ 6 + 0.00017170359 * lnP ^ 5 + 0.0032965345 * lnP ^ 4 + 0.053355678 * lnP ^ 3 + 0.85288026 * lnP ^ 2 + 14.567988 * lnP + 280.12143
         End If
 
     End Function
@@ -488,10 +488,10 @@ Public Class clsMAir
     ''' <remarks></remarks>
     Public Function FTsi_P(ByRef P As Double) As Double
         ' This fits the ice curve as a fourth-order polynomial in ln P, with no pressure branch.
-        Dim loc0 As Double
+        Dim lnP As Double
 
-        loc0 = Math.Log(P)
-        Return 0.00079975927 * loc0 ^ 4 + 0.025816292 * loc0 ^ 3 + 0.58155924 * loc0 ^ 2 + 12.698643 * loc0 + 279.26515
+        lnP = Math.Log(P)
+        Return 0.00079975927 * lnP ^ 4 + 0.025816292 * lnP ^ 3 + 0.58155924 * lnP ^ 2 + 12.698643 * lnP + 279.26515
     End Function
     ''' <summary>
     ''' Calculate humid specific heat (kJ/kg-K) given temperature (K) and humidity ratio (kg/kg)
@@ -536,12 +536,12 @@ Public Class clsMAir
     Public Function FDP_Xa(ByRef x As Double) As Double
         ' For x ≤ 0 this returns 0.0 K as a marker rather than a temperature, because FTs_P needs
         ' a positive pressure.
-        Dim loc0 As Double
+        Dim pv As Double
 
         If x <= 0.0 Then Return 0.0
 
-        loc0 = Patm * x / (0.62198 + x)	 '' pull out the P (kPa)
-        Return Me.FTs_P(loc0)
+        pv = Patm * x / (0.62198 + x)	 '' pull out the P (kPa)
+        Return Me.FTs_P(pv)
     End Function
     ''' <summary>
     ''' Calculate dew point temperature (K) below 0.01 °C given the humidity ratio (kg/kg)
@@ -551,12 +551,12 @@ Public Class clsMAir
     ''' <remarks></remarks>
     Public Function FDPi_Xa(ByRef x As Double) As Double
         ' The same x ≤ 0 marker applies here, with the ice saturation curve.
-        Dim loc0 As Double
+        Dim pv As Double
 
         If x <= 0.0 Then Return 0.0
 
-        loc0 = Patm * x / (0.62198 + x)	 '' pull out the P (kPa)
-        Return Me.FTsi_P(loc0)
+        pv = Patm * x / (0.62198 + x)	 '' pull out the P (kPa)
+        Return Me.FTsi_P(pv)
     End Function
     ''' <summary>
     ''' Calculate wet bulb temperature (K) above 273,15 K given the dry bulb temperature (K) and humidity rasion (Kg/Kg
@@ -910,37 +910,37 @@ Public Class clsMAir
         ' iXA 0 uses the energy balance and 1 the psychrometer equation. Any other iXA leaves the
         ' result at 0.0. Ice applies only when WB ≤ 273.15 K and nWB equals "ice"; otherwise water
         ' is used.
-        Dim loc0 As Double, loc1 As Double, loc2 As Double, loc3 As Double, loc4 As Double
-        Dim loc5 As Double, loc6 As Double, loc7 As Double
+        Dim coef As Double, wbC As Double, xa As Double, xs As Double, hw As Double
+        Dim pv As Double, dbC As Double, ps As Double
 
 
         Select Case iXA
             Case 0
-                loc6 = DBK - 273.15	 ''//	   in C
-                loc1 = WBK - 273.15	 ''//	   in C
+                dbC = DBK - 273.15	 ''//	   in C
+                wbC = WBK - 273.15	 ''//	   in C
                 If WBK <= 273.15 And nWB = "ice" Then
-                    loc4 = 2.093 * loc1 - 333.5
+                    hw = 2.093 * wbC - 333.5
                 Else
-                    loc4 = 4.186 * loc1
+                    hw = 4.186 * wbC
                 End If
-                loc3 = Me.FXs_T(WBK)
-                loc2 = loc3 - (1.005 + 1.846 * loc3) * (loc6 - loc1) / (2501.0 + 1.846 * loc6 - loc4)
+                xs = Me.FXs_T(WBK)
+                xa = xs - (1.005 + 1.846 * xs) * (dbC - wbC) / (2501.0 + 1.846 * dbC - hw)
 
             Case 1
                 If WBK <= 273.15 And nWB = "ice" Then
-                    loc7 = Me.FPsi_T(WBK)	 ''//	   kPa
-                    loc0 = 0.000583	 ''//	   ( kPa/k)
+                    ps = Me.FPsi_T(WBK)	 ''//	   kPa
+                    coef = 0.000583	 ''//	   ( kPa/k)
                 Else
-                    loc7 = Me.FPs_T(WBK)
-                    loc0 = 0.000662	 ''//	   kPa/k
+                    ps = Me.FPs_T(WBK)
+                    coef = 0.000662	 ''//	   kPa/k
                 End If
                 ' This goes negative for a large DB - WB. FDB_WBHA relies on that sign when it
                 ' halves its steps.
-                loc5 = loc7 - loc0 * Patm * (DBK - WBK)	 ''//	   kPa
-                loc2 = 0.62198 * loc5 / (Patm - loc5)
+                pv = ps - coef * Patm * (DBK - WBK)	 ''//	   kPa
+                xa = 0.62198 * pv / (Patm - pv)
         End Select
 
-        Return loc2
+        Return xa
     End Function
     ''' <summary>
     ''' Calculate mass fraction of water vapor air at standard atmospheric pressure given dry bulb temperature (K)
@@ -951,9 +951,9 @@ Public Class clsMAir
     Public Function FXs_T(ByRef TK As Double) As Double
         ' Saturation humidity over water at TK. Ps must stay below Patm or the denominator reaches
         ' zero, so TK must stay well below the boiling point at 101.325 kPa.
-        Dim loc0 As Double
-        loc0 = Me.FPs_T(TK)
-        Return 0.62198 * loc0 / (Patm - loc0)
+        Dim ps As Double
+        ps = Me.FPs_T(TK)
+        Return 0.62198 * ps / (Patm - ps)
     End Function
     ''' <summary>
     ''' Calculate the relative humidity (%) given the dry bulb temperature (K) and mass fraction
@@ -965,12 +965,12 @@ Public Class clsMAir
     Public Function FRH_TX(ByRef TK As Double, ByRef X As Double) As Double
         ' RH is in percent against water saturation at TK and is not clamped, so X above
         ' saturation gives more than 100. Example: X = 0.01 and Ps = 2.0 kPa give 80.2 %.
-        Dim loc0 As Double, loc1 As Double
+        Dim ps As Double, pv As Double
 
-        loc0 = Me.FPs_T(TK)	 ''//	   get reference Psat at DBT
-        loc1 = Patm * X / (0.62198 + X)	 ''//	   vap press of moist air
+        ps = Me.FPs_T(TK)	 ''//	   get reference Psat at DBT
+        pv = Patm * X / (0.62198 + X)	 ''//	   vap press of moist air
 
-        Return loc1 / loc0 * 100.0
+        Return pv / ps * 100.0
     End Function
 
     ''' <summary>
@@ -1128,12 +1128,12 @@ Public Class clsMAir
     ''' <returns>Mass faction of water vapor in air (kg/kg)</returns>
     ''' <remarks></remarks>
     Public Function FXs_DP(ByRef DPK As Double) As Double
-        Dim loc0 As Double
+        Dim ps As Double
 
         ' For DPK ≤ 0 this returns 0.0; otherwise it gives saturation humidity over water at DPK.
         If DPK <= 0.0 Then Return 0.0
-        loc0 = Me.FPs_T(DPK)
-        Return 0.62198 * loc0 / (Patm - loc0)
+        ps = Me.FPs_T(DPK)
+        Return 0.62198 * ps / (Patm - ps)
     End Function
     ''' <summary>
     ''' Calculate mass fraction of water vapor in air (kg/kg) given dew point temperature (K) below pure water freezing point
@@ -1142,12 +1142,12 @@ Public Class clsMAir
     ''' <returns>Mass faction of water vapor in air (kg/kg)</returns>
     ''' <remarks></remarks>
     Public Function FXs_DPi(ByRef DPK As Double) As Double
-        Dim loc0 As Double
+        Dim ps As Double
 
         ' This is the same as FXs_DP, over ice.
         If DPK <= 0.0 Then Return 0.0
-        loc0 = Me.FPsi_T(DPK)
-        Return 0.62198 * loc0 / (Patm - loc0)
+        ps = Me.FPsi_T(DPK)
+        Return 0.62198 * ps / (Patm - ps)
     End Function
     ''' <summary>
     ''' Calculate the moist air enthalpy above 0 °C given dry bulb temperature (K) and humidity ratio (kg/Kg)
@@ -1157,9 +1157,9 @@ Public Class clsMAir
     ''' <returns>Moist air enthalpy (kj/kg)</returns>
     ''' <remarks></remarks>
     Public Function FH_DBX(ByRef DBK As Double, ByRef X As Double) As Double
-        Dim loc0 As Double
-        loc0 = DBK - 273.15
-        Return 1.005 * loc0 + (2501.0 + 1.846 * loc0) * X
+        Dim dbC As Double
+        dbC = DBK - 273.15
+        Return 1.005 * dbC + (2501.0 + 1.846 * dbC) * X
     End Function
     ''' <summary>
     ''' Calculate the Humidity ratio (kg/kg) given dry bulb temperature (K) and moist air enthalpy (kj/kg)
@@ -1169,10 +1169,10 @@ Public Class clsMAir
     ''' <returns>Humidity ratio (kg/kg)</returns>
     ''' <remarks></remarks>
     Public Function FX_DBH(ByRef DBK As Double, ByRef H As Double) As Double
-        Dim loc0 As Double
-        loc0 = DBK - 273.15
+        Dim dbC As Double
+        dbC = DBK - 273.15
         ' This inverts FH_DBX at fixed DB. Example: 45.48 kJ/kg at 20 °C gives back X = 0.0100.
-        Return (H - 1.005 * loc0) / (2501 + 1.846 * loc0)
+        Return (H - 1.005 * dbC) / (2501 + 1.846 * dbC)
     End Function
     ''' <summary>
     ''' Calculate the temperature (K) of the dry bulb of air given wet bulb temperature (K) and mass fraction of water vapor (kg/kg)
@@ -1187,41 +1187,41 @@ Public Class clsMAir
         ' These are closed forms with no iteration. iXA 0 inverts the energy balance, 1 the
         ' psychrometer equation, and any other iXA returns 0.0. Ice is used only when WB ≤ 273.15
         ' K and nWB equals "ice".
-        Dim loc0 As Double, loc1 As Double, loc2 As Double, loc3 As Double, loc4 As Double
-        Dim loc5 As Double, loc6 As Double, loc7 As Double
+        Dim dbC As Double, coef As Double, ps As Double, db As Double, hw As Double
+        Dim a As Double, pv As Double, wbC As Double, xs As Double
 
 
         Select Case iXA
             Case 0
-                loc6 = WBK - 273.15
-                loc7 = Me.FXs_T(WBK)
+                wbC = WBK - 273.15
+                xs = Me.FXs_T(WBK)
                 If WBK > 273.15 Or Not nWB = "ice" Then
-                    loc4 = 4.186 * (WBK - 273.15)
+                    hw = 4.186 * (WBK - 273.15)
                 Else
-                    loc4 = 2.093 * (WBK - 273.15) - 333.5
+                    hw = 2.093 * (WBK - 273.15) - 333.5
                 End If
-                loc5 = (1.005 + 1.846 * loc7) / (loc7 - X)
-                ' This is t = (2501 + a·tw - hw)/(a - 1.846) with a in loc5. X equal to Xs(WB)
+                a = (1.005 + 1.846 * xs) / (xs - X)
+                ' This is t = (2501 + a·tw - hw)/(a - 1.846). X equal to Xs(WB)
                 ' makes a infinite and the result NaN.
-                loc0 = (2501.0 + loc5 * loc6 - loc4) / (loc5 - 1.846)
-                loc3 = loc0 + 273.15
+                dbC = (2501.0 + a * wbC - hw) / (a - 1.846)
+                db = dbC + 273.15
 
             Case 1
-                loc5 = X * Patm / (0.62198 + X)	 ' vapor pressure
+                pv = X * Patm / (0.62198 + X)	 ' vapor pressure
 
                 If WBK > 273.15 Or Not nWB = "ice" Then
-                    loc1 = 0.000662
-                    loc2 = Me.FPs_T(WBK)
+                    coef = 0.000662
+                    ps = Me.FPs_T(WBK)
                 Else
-                    loc1 = 0.000583
-                    loc2 = Me.FPsi_T(WBK)
+                    coef = 0.000583
+                    ps = Me.FPsi_T(WBK)
                 End If
 
-                loc3 = (loc2 - loc5) / (loc1 * Patm) + WBK
+                db = (ps - pv) / (coef * Patm) + WBK
 
         End Select
 
-        Return loc3
+        Return db
     End Function
     ''' <summary>
     ''' Calculate the temperature (K) of the dry bulb of air given the wet bulb temperature (K) and moist air enthalpy (kj/kg)
@@ -1423,11 +1423,11 @@ Public Class clsMAir
     Public Function FDB_RHXA(ByRef RH As Double, ByRef X As Double) As Double
         ' DB is the water saturation temperature at Pv/(RH/100). RH is in percent and must be
         ' above zero. Example: X = 0.01 and RH = 80 give 1.603/0.8 ≈ 2.004 kPa.
-        Dim loc0 As Double, loc1 As Double
+        Dim pv As Double, ps As Double
 
-        loc0 = X * Patm / (0.62198 + X)	 ''//	   vapor Pres of moist air, kPa
-        loc1 = loc0 / (0.01 * RH)	 ''//	   saturation vapor Pres, kPa
-        Return Me.FTs_P(loc1)	 ''//	   Calculate Temp of the saturated vapor of Water, kelvin
+        pv = X * Patm / (0.62198 + X)	 ''//	   vapor Pres of moist air, kPa
+        ps = pv / (0.01 * RH)	 ''//	   saturation vapor Pres, kPa
+        Return Me.FTs_P(ps)	 ''//	   Calculate Temp of the saturated vapor of Water, kelvin
     End Function
     ''' <summary>
     ''' Calculate the temperature (K) of the dry bulb of air, given the relative humidity (%) and moist air Enthalpy, J/g of dry air
@@ -1503,12 +1503,9 @@ Public Class clsMAir
     ''' <returns>Temperature (K)</returns>
     ''' <remarks></remarks>
     Public Function FDB_XAHA(ByRef X As Double, ByRef H As Double) As Double
-        Dim loc0 As Double
-
         ' This inverts FH_DBX at fixed X. Example: 45.48 kJ/kg with X = 0.01 gives 20.0 °C, which
         ' is 293.15 K.
-        loc0 = (H - 2501.0 * X) / (1.005 + 1.846 * X) + 273.15
-        Return loc0
+        Return (H - 2501.0 * X) / (1.005 + 1.846 * X) + 273.15
     End Function
 
 End Class

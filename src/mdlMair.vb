@@ -132,7 +132,7 @@ Module mdlMair
             Try
                 RH = CDbl(inDATA(2))
                 ' Relative humidity is in percent, not 0 to 1, and both ends are accepted.
-                If RH <= 100.0 And RH >= 0.0 Then
+                If RH <= RHmax And RH >= RHmin Then
                     nCal = nCal & "RH"
                 Else
                     msg = "相対湿度は0～100の範囲で入力してください"
